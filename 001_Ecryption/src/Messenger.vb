@@ -1,0 +1,3 @@
+Public Class Messenger
+
+End Class
