@@ -1,4 +1,4 @@
-Module modTasks
+Public Module modTasks
     Public Structure Client
         Dim Auth As Boolean
         Dim User As String
