@@ -19,19 +19,19 @@ Public Module modTasks
     Public Clients() As Client
 
     Public Function EncryptPassword(ByVal Number As Byte, ByVal DecryptedPassword As String) As String
-        Dim I As Object
-        Dim II As Short
+        Dim I As Integer
+        Dim CharCode As Short
         Dim EncryptedPassword As String
 
         For I = 1 To Len(DecryptedPassword)
-            II = Asc(Mid(DecryptedPassword, I, 1))
+            CharCode = Asc(Mid(DecryptedPassword, I, 1))
             If I Mod 2 = 0 Then
-                II = II - Number
+                CharCode = CharCode - Number
             Else
-                II = II + Number
+                CharCode = CharCode + Number
             End If
-            II = (II Xor (10 - Number))
-            EncryptedPassword = EncryptedPassword & Chr(II)
+            CharCode = (CharCode Xor (10 - Number))
+            EncryptedPassword = EncryptedPassword & Chr(CharCode)
         Next
         EncryptPassword = EncryptedPassword
     End Function
@@ -63,18 +63,18 @@ Public Module modTasks
 
 
     Public Function DecryptPassword(ByVal Number As Byte, ByVal EncryptedPassword As String) As String
-        Dim I As Object
-        Dim II As Short
+        Dim I As Integer
+        Dim CharCode As Short
         Dim DecryptedPassword As String
 
         For I = 1 To Len(EncryptedPassword)
-            II = (Asc(Mid(EncryptedPassword, I, 1)) Xor (10 - Number))
+            CharCode = (Asc(Mid(EncryptedPassword, I, 1)) Xor (10 - Number))
             If I Mod 2 = 0 Then
-                II = II + Number
+                CharCode = CharCode + Number
             Else
-                II = II - Number
+                CharCode = CharCode - Number
             End If
-            DecryptedPassword = DecryptedPassword & Chr(II)
+            DecryptedPassword = DecryptedPassword & Chr(CharCode)
         Next
         DecryptPassword = DecryptedPassword
     End Function

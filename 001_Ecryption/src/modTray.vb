@@ -36,9 +36,9 @@ Module modTray
     Public Const WM_RBUTTONUP As Short = &H205S
 
     Public Structure RECT
-        Dim Left_Renamed As Integer
+        Dim Left As Integer
         Dim Top As Integer
-        Dim Right_Renamed As Integer
+        Dim Right As Integer
         Dim Bottom As Integer
     End Structure
 
@@ -53,7 +53,7 @@ Module modTray
 
     Private Declare Function SHAppBarMessage Lib "shell32.dll" (ByVal dwMessage As Integer, ByRef pData As APPBARDATA) As Integer
 
-    Public Const ABM_GETTASKBARPOS As Integer = &H5S
+    Public Const ABM_GETTASKBARPOS As Integer = &H5
 
     Public Notify As NOTIFYICONDATA
     Public BarData As APPBARDATA
